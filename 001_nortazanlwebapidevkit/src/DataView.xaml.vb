@@ -195,7 +195,7 @@ Public Class DataView
     End Sub
 
     Private Sub AboutDialogShow()
-        Dim cAbout As New AboutBox With {
+        Dim cAbout As New About With {
             .ShowInTaskbar = False,
             .Owner = Me,
             .WindowStartupLocation = WindowStartupLocation.CenterOwner

@@ -18,7 +18,7 @@ Public Class Mutations : Inherits ApiBase
                 .ResponseUri = CreateResponseUriString()
             }
         costCalcTenant.Tenants = New List(Of mCostTenant)(10)
-        For Each mut In Mutaties
+        For Each mut In SharedValues.Mutaties
             costCalcTenant.Tenants.Add(New mCostTenant With {
                 .debtorkey = mut.debtorkey,
                 .enddate = mut.enddate,
@@ -51,7 +51,7 @@ Public Class Mutations : Inherits ApiBase
     ''' send keeps them for another try.
     ''' </summary>
     Private Sub Binding()
-        Mutaties.Clear()
+        SharedValues.Mutaties.Clear()
         pDataView.ucObject.ucMutaties.Refresh()
     End Sub
 

@@ -58,13 +58,13 @@ Public Class Notas : Inherits ApiBase
         End If
 
         With pDataView.ucNotas
-            .grdNotas.ItemsSource = Notas
+            .grdNotas.ItemsSource = SharedValues.Notas
             ' The label reads "Geen", "1" or the count, so the wording matches the number of
             ' bills.
-            Select Case Notas.Count
+            Select Case SharedValues.Notas.Count
                 Case 0 : .lblNotas.Content = "Geen Nota's ontvangen"
                 Case 1 : .lblNotas.Content = "1 Nota ontvangen"
-                Case Else : .lblNotas.Content = Notas.Count.ToString & " Nota's ontvangen"
+                Case Else : .lblNotas.Content = SharedValues.Notas.Count.ToString & " Nota's ontvangen"
             End Select
         End With
     End Sub
