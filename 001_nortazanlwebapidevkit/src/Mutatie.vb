@@ -1,5 +1,3 @@
-Imports nortaza.web.api.models
-
 ''' <summary>
 ''' A change of a parcel's occupant, recorded from a confirmed dialog until it is sent.
 ''' </summary>

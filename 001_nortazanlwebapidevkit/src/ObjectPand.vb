@@ -1,5 +1,3 @@
-Imports nortaza.web.api.models
-
 ''' <summary>
 ''' A property as the data view lists it, with its boiler location and, once loaded, its parcels.
 ''' </summary>

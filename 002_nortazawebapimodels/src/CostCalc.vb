@@ -1,4 +1,3 @@
-Imports Newtonsoft.Json
 ''' <summary>
 ''' The body of a cost calculation: the key, where the result goes, and the changed occupants.
 ''' </summary>

@@ -1,4 +1,3 @@
-Imports Newtonsoft.Json
 ''' <summary>
 ''' The bills of one occupant of one address.
 ''' </summary>

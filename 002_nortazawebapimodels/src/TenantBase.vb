@@ -1,4 +1,3 @@
-Imports Newtonsoft.Json
 ''' <summary>
 ''' Address and code of one occupant, shared by the tenants the API lists and the tenants it is sent.
 ''' </summary>

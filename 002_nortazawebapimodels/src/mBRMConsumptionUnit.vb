@@ -1,4 +1,3 @@
-Imports Newtonsoft.Json
 ''' <summary>
 ''' A boiler room's location, joined to a property by its number.
 ''' </summary>

@@ -1,4 +1,3 @@
-Imports Newtonsoft.Json
 ''' <summary>
 ''' One change of an occupant sent for a cost calculation: a move (dates and new name) or a name
 ''' change (name alone).
