@@ -18,7 +18,7 @@ Public Class tabJson
     Public Sub OnTabChange(sender As Object, e As SelectionChangedEventArgs) Handles subTab.SelectionChanged
         ' The sub-tab header text is the key into SharedValues.Requests. The selected content must
         ' be a subtabJson holding a RichTextBox, or the casts throw.
-        CreateRTF_with_Technical_Info(SharedValues.Requests(CType(subTab.SelectedItem, TabItem).Header.ToString), CType(CType(subTab.SelectedContent, subtabJson).Content, RichTextBox))
+        CreateRTF_with_Technical_Info(SharedValues.Requests(CType(subTab.SelectedItem, TabItem).Header.ToString), CType(CType(CType(subTab.SelectedItem, TabItem).Content, subtabJson).Content, RichTextBox))
     End Sub
     Private Sub CreateRTF_with_Technical_Info(myRequest As Request, myRTF As RichTextBox)
         Dim myFlowDocument = New FlowDocument()
