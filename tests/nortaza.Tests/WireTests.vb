@@ -28,4 +28,22 @@ Public Class WireTests
         Assert.Equal(New Byte() {1, 2, 3}, b.Notas.Single.filecontent)
     End Sub
 
+    <Fact>
+    Public Sub ChangesSentLeaveOutUnsetDatesAndCarryThePrepaids()
+        Dim rename As New mCostTenant With {.zipcode = "1011AB", .homenumber = "4", .debtorkey = "HV-004-A", .newtenantname = "P. Smit"}
+        Dim move As New mCostTenant With {.zipcode = "1011AB", .homenumber = "2", .debtorkey = "HV-002-C", .newtenantname = "K. Nieuw",
+            .enddate = New Date(2026, 12, 31), .startdate = New Date(2027, 1, 1), .miscellaneous = 10D,
+            .Prepaids = New List(Of mPrepaid) From {New mPrepaid With {.Service = Services.Heating, .Amount = 50.5D}}}
+        Dim body = JsonConvert.SerializeObject(New CostCalc With {.ApiKey = Guid.Empty, .ResponseUri = "test", .Tenants = New List(Of mCostTenant) From {rename, move}},
+                                               New JsonSerializerSettings With {.NullValueHandling = NullValueHandling.Ignore})
+        Dim sent = Linq.JObject.Parse(body)
+        Dim first = CType(sent("t")(0), Linq.JObject), second = CType(sent("t")(1), Linq.JObject)
+        Assert.Equal("P. Smit", CStr(first("nn")))
+        Assert.All({"s", "e", "m", "p"}, Sub(k) Assert.Null(first(k)))
+        Assert.Equal(New Date(2027, 1, 1), CDate(second("s")))
+        Assert.Equal(New Date(2026, 12, 31), CDate(second("e")))
+        Assert.Equal(10D, CDec(second("m")))
+        Assert.Equal("[{""s"":1,""a"":50.5}]", second("p").ToString(Formatting.None))
+    End Sub
+
 End Class
