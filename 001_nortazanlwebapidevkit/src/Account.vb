@@ -28,6 +28,7 @@ Public Class Account : Inherits ApiBase
         Dim jResponse As KeyResponse = JsonConvert.DeserializeObject(Of KeyResponse)(RQ.JSONresponse, JsonCfg)
         ' Binding and closing the dialog run only on the Else branch. An error returns the wizard
         ' to the mail page.
+        If jResponse Is Nothing Then pLoginWizard.kitWizard.CurrentPage = pLoginWizard.MailPage : WaitDialog.Close() : Exit Sub
         If jResponse.ex IsNot Nothing Then pLoginWizard.kitWizard.CurrentPage = pLoginWizard.MailPage : WaitDialog.ShowError(jResponse.ex) : Exit Sub Else Binding(jResponse.keys) : WaitDialog.Close()
     End Sub
 

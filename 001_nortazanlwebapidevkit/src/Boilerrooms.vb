@@ -18,8 +18,8 @@ Public Class Boilerrooms
 
     Public Overrides Sub ApiResponse(json As String)
         Me.RQ.JSONresponse = json
-        ' An empty or cancelled response returns here, before the busy dialog is closed.
-        If String.IsNullOrEmpty(Me.RQ.JSONresponse) Then Exit Sub
+        ' An empty or cancelled response closes the busy dialog and returns here.
+        If String.IsNullOrEmpty(Me.RQ.JSONresponse) Then Me.WaitDialog.Close() : Exit Sub
         Me.WaitDialog.Close()
         Dim jsonserializersettings As New JsonSerializerSettings With {.NullValueHandling = NullValueHandling.Ignore}
         Dim allBoilers = JsonConvert.DeserializeObject(Of List(Of nortaza.web.api.models.mBRMConsumptionUnit))(Me.RQ.JSONresponse, jsonserializersettings)

@@ -21,6 +21,7 @@ Public Class Debtor : Inherits ApiBase
         If String.IsNullOrEmpty(RQ.JSONresponse) Then pLoginWizard.kitWizard.CurrentPage = pLoginWizard.MailPage : WaitDialog.Close() : Exit Sub
         Dim JsonCfg As New JsonSerializerSettings With {.NullValueHandling = NullValueHandling.Ignore}
         Dim jResponse As DebtorResponse = JsonConvert.DeserializeObject(Of DebtorResponse)(RQ.JSONresponse, JsonCfg)
+        If jResponse Is Nothing Then pLoginWizard.kitWizard.CurrentPage = pLoginWizard.MailPage : WaitDialog.Close() : Exit Sub
         If jResponse.ex IsNot Nothing Then pLoginWizard.kitWizard.CurrentPage = pLoginWizard.MailPage : WaitDialog.ShowError(jResponse.ex) : Exit Sub
         Binding(jResponse.Debtors)
         WaitDialog.Close()

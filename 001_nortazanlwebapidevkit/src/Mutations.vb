@@ -41,6 +41,7 @@ Public Class Mutations : Inherits ApiBase
         If String.IsNullOrEmpty(RQ.JSONresponse) Then WaitDialog.Close() : Exit Sub
         Dim JsonCfg As New JsonSerializerSettings With {.NullValueHandling = NullValueHandling.Ignore}
         Dim jResponse As CostResponse = JsonConvert.DeserializeObject(Of CostResponse)(RQ.JSONresponse, JsonCfg)
+        If jResponse Is Nothing Then WaitDialog.Close() : Exit Sub
         If jResponse.ex IsNot Nothing Then WaitDialog.ShowError(jResponse.ex) : Exit Sub
         Binding()
         WaitDialog.UpdateText("Mutatie(s) zijn succesvol verzonden", True)

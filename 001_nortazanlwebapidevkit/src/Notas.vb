@@ -12,10 +12,9 @@ Public Class Notas : Inherits ApiBase
         RQ = Requests("Notas")
         WaitDialog = New BusyDialog(pDataView)
         RQ.Address = New Uri(New Uri(My.Settings.DefaultBaseURI), RQ.Port)
-        ' The request text logs the key in upper case, while the header sends the shared key's
-        ' default text.
+        ' The request text logs the key in upper case, while the header sends its default text.
         Dim jsonHeaderMap As New Dictionary(Of String, String) From {
-                     {"Apikey", SharedValues.ApiKey.ToString},
+                     {"Apikey", ApiKey.ToString},
                      {"Testmode", TestMode.ToString}
                     } : RQ.JSONrequest = $"(Apikey={ApiKey.ToString.ToUpper},Testmode={TestMode.ToString})"
         ApiPost(RQ.Address, jsonHeaderMap)
@@ -25,13 +24,14 @@ Public Class Notas : Inherits ApiBase
         RQ.JSONresponse = json
         ' A body of the literal word "null", in any letter case, counts as no answer, the same as
         ' an empty one.
-        If String.IsNullOrEmpty(RQ.JSONresponse) OrElse json.ToLower = "null" Then Exit Sub
+        If String.IsNullOrEmpty(RQ.JSONresponse) OrElse json.ToLower = "null" Then WaitDialog.Close() : Exit Sub
         Dim JsonCfg As New JsonSerializerSettings With {.NullValueHandling = NullValueHandling.Ignore}
         Dim jResponse As BillsResponse = JsonConvert.DeserializeObject(Of BillsResponse)(RQ.JSONresponse, JsonCfg)
         ' Deserialising can still give Nothing, so this check comes before reading ex.
         If jResponse Is Nothing Then WaitDialog.ShowError("No response received") : Exit Sub
         If jResponse.ex IsNot Nothing Then WaitDialog.ShowError(jResponse.ex) : Exit Sub
         Binding(jResponse)
+        WaitDialog.Close()
     End Sub
 
     ''' <summary>

@@ -19,10 +19,11 @@ Public Class Properties : Inherits ApiBase
         If String.IsNullOrEmpty(RQ.JSONresponse) Then pLoginWizard.kitWizard.CurrentPage = pLoginWizard.MailPage : WaitDialog.Close() : Exit Sub
         Dim JsonCfg As New JsonSerializerSettings With {.NullValueHandling = NullValueHandling.Ignore}
         Dim jResponse As mvPropertiesResponse = JsonConvert.DeserializeObject(Of mvPropertiesResponse)(RQ.JSONresponse, JsonCfg)
+        If jResponse Is Nothing Then pLoginWizard.kitWizard.CurrentPage = pLoginWizard.MailPage : WaitDialog.Close() : Exit Sub
         If jResponse.ex IsNot Nothing Then WaitDialog.ShowError(jResponse.ex) : Exit Sub
         ' With no properties the wizard stays open and shows the error instead of opening an empty
         ' view.
-        If jResponse.Properties.Count = 0 Then WaitDialog.ShowError("Geen Objecten ontvangen!") : Exit Sub
+        If jResponse.Properties Is Nothing OrElse jResponse.Properties.Count = 0 Then WaitDialog.ShowError("Geen Objecten ontvangen!") : Exit Sub
         Binding(jResponse.Properties)
         WaitDialog.Close()
         ' The wizard closes only after Binding has opened the data view.

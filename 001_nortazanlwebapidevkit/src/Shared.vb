@@ -224,9 +224,9 @@ Public Class SharedTools
     Return False
   End Function
   Public Shared Function IsEmail(email As String) As Boolean
-    ' Static, so the regex is built once. Only lowercase letters match, and the last label needs 2
-    ' to 4 letters.
-    Static myRegex As New Regex("^[_a-z0-9-]+(.[a-z0-9-.]+)@[a-z0-9-]+(.[a-z0-9-]+)*(.[a-z]{2,4})$")
+    ' Static, so the regex is built once. Only lowercase letters match, and the last label needs at
+    ' least 2 letters.
+    Static myRegex As New Regex("^[_a-z0-9-]+(\.[a-z0-9-.]+)*@[a-z0-9-]+(\.[a-z0-9-]+)*(\.[a-z]{2,})$")
     Return myRegex.IsMatch(email)
   End Function
   Public Shared Function IsLeegstand(Naam As String) As Boolean

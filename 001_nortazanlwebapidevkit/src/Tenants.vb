@@ -13,7 +13,7 @@ Public Class Tenants : Inherits ApiBase
         WaitDialog = New BusyDialog("Opvragen Percelen...", pDataView)
         RQ.Address = New Uri(New Uri(My.Settings.DefaultBaseURI), RQ.Port)
         Dim jsonHeaderMap As New Dictionary(Of String, String) From {
-                     {"Apikey", SharedValues.ApiKey.ToString},
+                     {"Apikey", ApiKey.ToString},
                      {"PropertyNr", ObjectNr.ToString}
                     } : RQ.JSONrequest = $"(Apikey={ApiKey.ToString.ToUpper},PropertyNr={ObjectNr.ToString})"
         ApiPost(RQ.Address, jsonHeaderMap)
@@ -24,6 +24,7 @@ Public Class Tenants : Inherits ApiBase
         If String.IsNullOrEmpty(RQ.JSONresponse) Then WaitDialog.Close() : Exit Sub
         Dim JsonCfg As New JsonSerializerSettings With {.NullValueHandling = NullValueHandling.Ignore}
         Dim jResponse As nortazaTenantsResponse = JsonConvert.DeserializeObject(Of nortazaTenantsResponse)(RQ.JSONresponse, JsonCfg)
+        If jResponse Is Nothing Then WaitDialog.Close() : Exit Sub
         If jResponse.ex IsNot Nothing Then WaitDialog.ShowError(jResponse.ex) : Exit Sub
         ' The dialog closes only after the grids are rebound. On an error it stays open to show
         ' the message.
