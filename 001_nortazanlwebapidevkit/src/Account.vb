@@ -13,7 +13,7 @@ Public Class Account : Inherits ApiBase
     Public Sub GetKeys(UName As String, PWord As String)
         RQ = Requests("Toegangscodes")
         WaitDialog = New BusyDialog("Opvragen Toegangscodes...", pLoginWizard)
-        RQ.Address = New Uri(New Uri(My.Settings.DefaultBaseURI), RQ.Port)
+        RQ.Address = New Uri(New Uri(My.Settings.DefaultBaseURI), RQ.Endpoint)
         Dim jsonHeaderMap As New Dictionary(Of String, String) From {
                      {"Username", UName},
                      {"Password", PWord}

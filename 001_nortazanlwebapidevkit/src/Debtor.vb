@@ -11,7 +11,7 @@ Public Class Debtor : Inherits ApiBase
         RQ = Requests("Debiteuren")
         WaitDialog = New BusyDialog("Opvragen Debiteuren...", pLoginWizard)
         ' The key is appended in upper case to the endpoint path and sent as a GET.
-        RQ.Address = New Uri(New Uri(My.Settings.DefaultBaseURI), RQ.Port & ApiKey.ToString.ToUpper)
+        RQ.Address = New Uri(New Uri(My.Settings.DefaultBaseURI), RQ.Endpoint & ApiKey.ToString.ToUpper)
         ApiGet(RQ.Address)
     End Sub
 

@@ -12,7 +12,7 @@ Public Class Mutations : Inherits ApiBase
     Public Sub SendCostCalc(ApiKey As Guid, Optional CreateJSONonly As Boolean = False)
         RQ = Requests("Mutaties")
         If CreateJSONonly = False Then WaitDialog = New BusyDialog("Versturen Mutaties...", pDataView)
-        RQ.Address = New Uri(New Uri(My.Settings.DefaultBaseURI), RQ.Port)
+        RQ.Address = New Uri(New Uri(My.Settings.DefaultBaseURI), RQ.Endpoint)
         Dim costCalcTenant As New CostCalc With {
                 .ApiKey = ApiKey,
                 .ResponseUri = CreateResponseUriString()

@@ -11,7 +11,7 @@ Public Class Notas : Inherits ApiBase
     Public Sub GetBills(ApiKey As Guid, TestMode As Boolean)
         RQ = Requests("Notas")
         WaitDialog = New BusyDialog(pDataView)
-        RQ.Address = New Uri(New Uri(My.Settings.DefaultBaseURI), RQ.Port)
+        RQ.Address = New Uri(New Uri(My.Settings.DefaultBaseURI), RQ.Endpoint)
         ' The request text logs the key in upper case, while the header sends its default text.
         Dim jsonHeaderMap As New Dictionary(Of String, String) From {
                      {"Apikey", ApiKey.ToString},

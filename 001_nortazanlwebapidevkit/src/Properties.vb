@@ -10,7 +10,7 @@ Public Class Properties : Inherits ApiBase
     Public Sub GetProperties(ApiKey As Guid)
         RQ = Requests("Objecten")
         WaitDialog = New BusyDialog("Opvragen Objecten...", pLoginWizard)
-        RQ.Address = New Uri(New Uri(My.Settings.DefaultBaseURI), RQ.Port & ApiKey.ToString.ToUpper)
+        RQ.Address = New Uri(New Uri(My.Settings.DefaultBaseURI), RQ.Endpoint & ApiKey.ToString.ToUpper)
         ApiGet(RQ.Address)
     End Sub
 

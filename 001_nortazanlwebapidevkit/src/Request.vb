@@ -1,12 +1,12 @@
 Imports System.Windows.Documents
 
 ''' <summary>
-''' Holds one endpoint's settings plus the last JSON sent and received. Port is used as a path
+''' Holds one endpoint's settings plus the last JSON sent and received. Endpoint is used as a path
 ''' segment (see Boilerrooms).
 ''' </summary>
 Public Class Request
     Property Address As Uri
-    Property Port As String
+    Property Endpoint As String
     Property HelpLink As String
     Property Sources As List(Of Paragraph)
     Property JSONrequest As String

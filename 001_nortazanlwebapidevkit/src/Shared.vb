@@ -37,13 +37,13 @@ Public Class SharedValues
   Public Shared Notas As New List(Of Nota)(50)
   'Opvulling
   Public Shared Sub FillRequestList()
-    Requests.Add("Toegangscodes", New Request With {.HelpLink = "Help/Api/POST-api-Account-GetKeys", .Port = "api/Account/GetKeys", .Sources = GetSources("HttpClient_post")})
-    Requests.Add("Debiteuren", New Request With {.HelpLink = "Help/Api/GET-api-Debtor-GetDebtors_ApiKey", .Port = "api/Debtor/GetDebtors?ApiKey=", .Sources = GetSources("WebClient")})
-    Requests.Add("Objecten", New Request With {.HelpLink = "Help/Api/GET-api-v1-MeasuredValues-Properties-apikey", .Port = "api/v1/MeasuredValues/Properties/", .Sources = GetSources("WebClient")})
-    Requests.Add("Ketelruimtes", New Request With {.HelpLink = "Help/Api/GET-api-v1-BoilerRooms-ConsumptionUnits-apikey", .Port = "api/v1/BoilerRooms/ConsumptionUnits/", .Sources = GetSources("WebClient")})
-    Requests.Add("Percelen", New Request With {.HelpLink = "Help/Api/POST-api-ConsumptionUnits-nortazaTenants", .Port = "api/ConsumptionUnits/nortazaTenants", .Sources = GetSources("HttpClient_post")})
-    Requests.Add("Mutaties", New Request With {.HelpLink = "Help/Api/POST-api-costcalculation-tenantvals", .Port = "api/costcalculation/tenantvals", .Sources = GetSources("HttpClient")})
-    Requests.Add("Notas", New Request With {.HelpLink = "Help/Api/POST-api-costcalculation-GetBills", .Port = "api/costcalculation/GetBills", .Sources = GetSources("HttpClient_post")})
+    Requests.Add("Toegangscodes", New Request With {.HelpLink = "Help/Api/POST-api-Account-GetKeys", .Endpoint = "api/Account/GetKeys", .Sources = GetSources("HttpClient_post")})
+    Requests.Add("Debiteuren", New Request With {.HelpLink = "Help/Api/GET-api-Debtor-GetDebtors_ApiKey", .Endpoint = "api/Debtor/GetDebtors?ApiKey=", .Sources = GetSources("WebClient")})
+    Requests.Add("Objecten", New Request With {.HelpLink = "Help/Api/GET-api-v1-MeasuredValues-Properties-apikey", .Endpoint = "api/v1/MeasuredValues/Properties/", .Sources = GetSources("WebClient")})
+    Requests.Add("Ketelruimtes", New Request With {.HelpLink = "Help/Api/GET-api-v1-BoilerRooms-ConsumptionUnits-apikey", .Endpoint = "api/v1/BoilerRooms/ConsumptionUnits/", .Sources = GetSources("WebClient")})
+    Requests.Add("Percelen", New Request With {.HelpLink = "Help/Api/POST-api-ConsumptionUnits-nortazaTenants", .Endpoint = "api/ConsumptionUnits/nortazaTenants", .Sources = GetSources("HttpClient_post")})
+    Requests.Add("Mutaties", New Request With {.HelpLink = "Help/Api/POST-api-costcalculation-tenantvals", .Endpoint = "api/costcalculation/tenantvals", .Sources = GetSources("HttpClient")})
+    Requests.Add("Notas", New Request With {.HelpLink = "Help/Api/POST-api-costcalculation-GetBills", .Endpoint = "api/costcalculation/GetBills", .Sources = GetSources("HttpClient_post")})
   End Sub
   ''' <summary>
   ''' Source files come from the ClickOnce data directory when network-deployed, otherwise from

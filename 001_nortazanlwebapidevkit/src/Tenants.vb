@@ -11,7 +11,7 @@ Public Class Tenants : Inherits ApiBase
     Public Sub GetTenants(ApiKey As Guid, ObjectNr As Integer)
         RQ = Requests("Percelen")
         WaitDialog = New BusyDialog("Opvragen Percelen...", pDataView)
-        RQ.Address = New Uri(New Uri(My.Settings.DefaultBaseURI), RQ.Port)
+        RQ.Address = New Uri(New Uri(My.Settings.DefaultBaseURI), RQ.Endpoint)
         Dim jsonHeaderMap As New Dictionary(Of String, String) From {
                      {"Apikey", ApiKey.ToString},
                      {"PropertyNr", ObjectNr.ToString}

@@ -27,7 +27,7 @@ Public Class tabJson
         Dim boolJson = My.Settings.JsonFormat
         ' WebApi 
         myFlowDocument.Blocks.Add(MakeHeader("URI Documentatie"))
-        myFlowDocument.Blocks.Add(MakeHyperlink(myRequest.Port, myRequest.HelpLink))
+        myFlowDocument.Blocks.Add(MakeHyperlink(myRequest.Endpoint, myRequest.HelpLink))
         ' Without an Address the whole address section, header included, is left out.
         If Not myRequest.Address Is Nothing Then
             myFlowDocument.Blocks.Add(MakeHeader("URI Adres"))
@@ -77,12 +77,12 @@ Public Class tabJson
         ' The background is ARGB: alpha 06 on the header's own green gives a faint tint.
         Return New Paragraph(New Run(myTitel) With {.FontSize = 13, .FontStyle = FontStyles.Italic, .FontWeight = FontWeights.Bold, .Foreground = New BrushConverter().ConvertFrom("#80C342")}) With {.Background = New BrushConverter().ConvertFrom("#0680C342")}
     End Function
-    Private Function MakeHyperlink(MyPort As String, MyHelp As String) As Paragraph
-        ' Port and help link are resolved against DefaultBaseURI, and an absolute value replaces
-        ' the base. The link shows the port address but opens the help page.
-        MyPort = New Uri(New Uri(My.Settings.DefaultBaseURI), MyPort).AbsoluteUri
+    Private Function MakeHyperlink(MyEndpoint As String, MyHelp As String) As Paragraph
+        ' Endpoint and help link are resolved against DefaultBaseURI, and an absolute value replaces
+        ' the base. The link shows the endpoint address but opens the help page.
+        MyEndpoint = New Uri(New Uri(My.Settings.DefaultBaseURI), MyEndpoint).AbsoluteUri
         Dim myNavigateUri = New Uri(New Uri(My.Settings.DefaultBaseURI), MyHelp)
-        Dim myHyperLink = New Hyperlink(New Run(MyPort)) With {.NavigateUri = myNavigateUri, .IsEnabled = True, .ToolTip = "Specificaties"}
+        Dim myHyperLink = New Hyperlink(New Run(MyEndpoint)) With {.NavigateUri = myNavigateUri, .IsEnabled = True, .ToolTip = "Specificaties"}
         Dim myParagraph = New Paragraph()
         myParagraph.Inlines.Add(myHyperLink)
         Return myParagraph
