@@ -14,11 +14,11 @@ Public Class Account : Inherits ApiBase
         RQ = Requests("Toegangscodes")
         WaitDialog = New BusyDialog("Opvragen Toegangscodes...", pLoginWizard)
         RQ.Address = New Uri(New Uri(My.Settings.DefaultBaseURI), RQ.Endpoint)
-        Dim jsonHeaderMap As New Dictionary(Of String, String) From {
+        Dim formFields As New Dictionary(Of String, String) From {
                      {"Username", UName},
                      {"Password", PWord}
                     } : RQ.JSONrequest = $"(Username={UName},PWord=++++++++)"
-        ApiPost(RQ.Address, jsonHeaderMap)
+        ApiPost(RQ.Address, formFields)
     End Sub
 
     Public Overrides Sub ApiResponse(json As String)

@@ -60,10 +60,10 @@ Public Class DataView
     End Sub
 
     Private Sub OnSelectionChange(sender As Object, e As SelectionChangedEventArgs) Handles grdObjects.SelectionChanged
-        Dim tObjecpand = CType(grdObjects.SelectedItem, ObjectPand)
+        Dim tObjectpand = CType(grdObjects.SelectedItem, ObjectPand)
         BoilerTab.Visibility = Visibility.Collapsed
         StatistiekTab.Visibility = Visibility.Collapsed
-        LocatieTab.Visibility = If(tObjecpand IsNot Nothing AndAlso tObjecpand.Boiler IsNot Nothing AndAlso tObjecpand.Boiler.GeoLocation IsNot Nothing, Visibility.Visible, Visibility.Collapsed)
+        LocatieTab.Visibility = If(tObjectpand IsNot Nothing AndAlso tObjectpand.Boiler IsNot Nothing AndAlso tObjectpand.Boiler.GeoLocation IsNot Nothing, Visibility.Visible, Visibility.Collapsed)
         mnuBoilerTab.Visibility = BoilerTab.Visibility
         mnuLocatieTab.Visibility = LocatieTab.Visibility
         mnuStatistiekTab.Visibility = StatistiekTab.Visibility

@@ -164,11 +164,11 @@ Public Class LoginWizard
             apiKeyGuid = cKey.gkey
             My.Settings.ApiKey = cKey.gkey.ToString
         ElseIf TypeOf cmbDebts.SelectedItem Is web.api.models.mDebtor Then
-            Dim cKey = DirectCast(cmbDebts.SelectedItem, web.api.models.mDebtor)
-            Me.txtDebt.Text = $"Nr. {cKey.Number.ToString}" + vbCrLf +
-                  $"{cKey.Name1}" + vbCrLf +
-                  $"{cKey.Adress}" + vbCrLf +
-                  $"{cKey.ZipAndCity}"
+            Dim cDebtor = DirectCast(cmbDebts.SelectedItem, web.api.models.mDebtor)
+            Me.txtDebt.Text = $"Nr. {cDebtor.Number.ToString}" + vbCrLf +
+                  $"{cDebtor.Name1}" + vbCrLf +
+                  $"{cDebtor.Adress}" + vbCrLf +
+                  $"{cDebtor.ZipAndCity}"
             Me.txtMsg.Text = ""
         End If
     End Sub

@@ -12,12 +12,12 @@ Public Class Notas : Inherits ApiBase
         RQ = Requests("Notas")
         WaitDialog = New BusyDialog(pDataView)
         RQ.Address = New Uri(New Uri(My.Settings.DefaultBaseURI), RQ.Endpoint)
-        ' The request text logs the key in upper case, while the header sends its default text.
-        Dim jsonHeaderMap As New Dictionary(Of String, String) From {
+        ' The request text logs the key in upper case, while the form field sends its default text.
+        Dim formFields As New Dictionary(Of String, String) From {
                      {"Apikey", ApiKey.ToString},
                      {"Testmode", TestMode.ToString}
                     } : RQ.JSONrequest = $"(Apikey={ApiKey.ToString.ToUpper},Testmode={TestMode.ToString})"
-        ApiPost(RQ.Address, jsonHeaderMap)
+        ApiPost(RQ.Address, formFields)
     End Sub
 
     Public Overrides Sub ApiResponse(json As String)

@@ -12,11 +12,11 @@ Public Class Tenants : Inherits ApiBase
         RQ = Requests("Percelen")
         WaitDialog = New BusyDialog("Opvragen Percelen...", pDataView)
         RQ.Address = New Uri(New Uri(My.Settings.DefaultBaseURI), RQ.Endpoint)
-        Dim jsonHeaderMap As New Dictionary(Of String, String) From {
+        Dim formFields As New Dictionary(Of String, String) From {
                      {"Apikey", ApiKey.ToString},
                      {"PropertyNr", ObjectNr.ToString}
                     } : RQ.JSONrequest = $"(Apikey={ApiKey.ToString.ToUpper},PropertyNr={ObjectNr.ToString})"
-        ApiPost(RQ.Address, jsonHeaderMap)
+        ApiPost(RQ.Address, formFields)
     End Sub
 
     Public Overrides Sub ApiResponse(json As String)
@@ -34,17 +34,17 @@ Public Class Tenants : Inherits ApiBase
 
     Private Sub Binding(lTenants As List(Of mCostTenantNORTAZA))
         Dim lListFromResponse As New List(Of ObjectPerceel)(100)
-        Dim lCurrentTenant As ObjectPerceel = Nothing
+        Dim lCurrentPerceel As ObjectPerceel = Nothing
         Dim lCurrentObject As ObjectPand = pDataView.grdObjects.SelectedItem
         For Each lResp As mCostTenantNORTAZA In lTenants
             ' A new parcel starts when the postcode or house number changes from the previous row.
             ' Rows for one address must therefore arrive next to each other, or that address is
             ' split into two parcels.
-            If lCurrentTenant Is Nothing OrElse lCurrentTenant.Postcode <> lResp.zipcode OrElse lCurrentTenant.Huisnummer <> lResp.homenumber Then
-                lCurrentTenant = New ObjectPerceel With {.Postcode = lResp.zipcode, .Huisnummer = lResp.homenumber, .Bewoners = New List(Of PerceelBewoner)(4)}
-                lListFromResponse.Add(lCurrentTenant)
+            If lCurrentPerceel Is Nothing OrElse lCurrentPerceel.Postcode <> lResp.zipcode OrElse lCurrentPerceel.Huisnummer <> lResp.homenumber Then
+                lCurrentPerceel = New ObjectPerceel With {.Postcode = lResp.zipcode, .Huisnummer = lResp.homenumber, .Bewoners = New List(Of PerceelBewoner)(4)}
+                lListFromResponse.Add(lCurrentPerceel)
             End If
-            With lCurrentTenant.Bewoners
+            With lCurrentPerceel.Bewoners
                 .Add(New PerceelBewoner With {
                      .Code = lResp.debtorkey,
                      .Naam = lResp.tenantname,
