@@ -12,7 +12,7 @@ Public Class Boilerrooms
         Me.WaitDialog = New BusyDialog(pDataView)
         ' Resolves as a relative URI. If the base URI has no trailing slash, its last segment is
         ' replaced.
-        Me.RQ.Address = (New Uri(New Uri(My.Settings.DefaultBaseURI), Me.RQ.Endpoint & ApiKey.ToString.ToUpper))
+        Me.RQ.Address = New Uri(New Uri(My.Settings.DefaultBaseURI), Me.RQ.Endpoint & ApiKey.ToString.ToUpper)
         ApiGet(Me.RQ.Address)
     End Sub
 

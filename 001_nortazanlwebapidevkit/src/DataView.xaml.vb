@@ -85,21 +85,20 @@ Public Class DataView
         Dim tTabControl = CType(sender, TabControl),
             cObjectpand = TryCast(grdObjects.SelectedItem, ObjectPand)
         If cObjectpand Is Nothing Then Exit Sub
-        Dim tObjecpand = CType(grdObjects.SelectedItem, ObjectPand)
         ' These indexes must follow the TabItem order in the XAML: Object, Boiler, Locatie,
         ' Nota's, Statistiek, JSON. Reordering the tabs without updating these cases sends objects
         ' to the wrong control.
         Select Case tTabControl.SelectedIndex
             Case 0
-                ucObject.selectedObject = tObjecpand
+                ucObject.selectedObject = cObjectpand
             Case 1
-                ucBoiler.selectedObject = tObjecpand
+                ucBoiler.selectedObject = cObjectpand
             Case 2
-                ucLocatie.selectedObject = tObjecpand
+                ucLocatie.selectedObject = cObjectpand
             Case 3
-                ucNotas.selectedObject = tObjecpand
+                ucNotas.selectedObject = cObjectpand
             Case 4
-                ucStatistiek.selectedObject = tObjecpand
+                ucStatistiek.selectedObject = cObjectpand
             Case 5
                 'JSON
         End Select

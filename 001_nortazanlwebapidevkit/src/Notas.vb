@@ -101,8 +101,7 @@ Public Class Notas : Inherits ApiBase
     End Function
 
     Private Function GetObject(Pcode As String, Hnummer As String) As Integer
-        For Each obj In pDataView.grdObjects.ItemsSource
-            Dim vPand As ObjectPand = obj
+        For Each vPand As ObjectPand In pDataView.grdObjects.ItemsSource
             If vPand.Percelen IsNot Nothing AndAlso vPand.Percelen.Exists(Function(p) p.Postcode = Pcode AndAlso p.Huisnummer = Hnummer) Then Return vPand.Id
         Next
         Return 0

@@ -124,8 +124,7 @@ Public Class SharedTools
   ''' </summary>
   Public Shared Function Unix2Date(ePoch As Double) As Date
     Try
-      Dim d As Date = DateAdd("s", ePoch, "01/01/1970 00:00:00")
-      Return d
+      Return DateAdd("s", ePoch, "01/01/1970 00:00:00")
     Catch e As OverflowException
       Return Nothing
     Catch ex As Exception
@@ -209,7 +208,7 @@ Public Class SharedTools
   ''' </summary>
   Public Shared Function IsValidUri(uriStr As String) As Boolean
     ' validatie 1
-    Dim uriIn As Uri = New Uri("http://company.example")
+    Dim uriIn As Uri = Nothing
     If Uri.TryCreate(uriStr, UriKind.Absolute, uriIn) Then
       ' validatie 2
       Try
@@ -231,7 +230,7 @@ Public Class SharedTools
   End Function
   Public Shared Function IsLeegstand(Naam As String) As Boolean
     ' leegstand kunnen we niet onderscheiden van een ongelabelde brand.
-    Dim aName As String = Naam.ToLower.Trim.Trim.Replace(".", "").Replace(" ", "")
+    Dim aName As String = Naam.ToLower.Trim.Replace(".", "").Replace(" ", "")
     If String.IsNullOrEmpty(aName) OrElse aName.Contains("leegstand") OrElse aName.Contains("onbewoon") OrElse aName.Contains("onbeken") OrElse aName = "leeg" OrElse aName = "nietaktief" OrElse aName = "nietactief" Then
       Return True
     End If

@@ -55,7 +55,7 @@ Public Class Tenants : Inherits ApiBase
             End With
         Next
         ' The result replaces the selected object's parcel list instead of adding to it.
-        CType(pDataView.grdObjects.SelectedItem, ObjectPand).Percelen = lListFromResponse
+        lCurrentObject.Percelen = lListFromResponse
         ' Refresh rebuilds the rows, so the objects grid picks up the replaced list.
         pDataView.grdObjects.Items.Refresh()
         Binding(lListFromResponse)
