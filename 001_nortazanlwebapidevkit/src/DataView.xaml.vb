@@ -142,19 +142,19 @@ Public Class DataView
             Case "mnuGMTab"
                 ' {lat} and {long} are placeholders in the URL. Yandex takes longitude first in
                 ' ll.
-                LocationTabChanged("https://www.google.com/maps/@?api=1&map_action=map&zoom=19&center={lat}%2C{long}")
+                LocationTabChanged(SharedValues.urlGM)
             Case "mnuBMTab"
-                LocationTabChanged("https://www.bing.com/maps?cp={lat}~{long}&lvl=19")
+                LocationTabChanged(SharedValues.urlBM)
             Case "mnuYMTab"
-                LocationTabChanged("https://yandex.com/maps/?ll={long}%2C{lat}&z=18")
+                LocationTabChanged(SharedValues.urlYM)
             Case "mnuOMTab"
-                LocationTabChanged("https://www.openstreetmap.org/#map=19/{lat}/{long}")
+                LocationTabChanged(SharedValues.urlOM)
             Case "mnuGSTab"
-                LocationTabChanged("https://www.google.com/maps/@?api=1&map_action=map&zoom=18&center={lat}%2C{long}&basemap=satellite")
+                LocationTabChanged(SharedValues.urlGS)
             Case "mnuBSTab"
-                LocationTabChanged("https://www.bing.com/maps?cp={lat}~{long}&lvl=18&style=h")
+                LocationTabChanged(SharedValues.urlBS)
             Case "mnuYSTab"
-                LocationTabChanged("https://yandex.com/maps/?ll={long}%2C{lat}&z=19&l=sat")
+                LocationTabChanged(SharedValues.urlYS)
             Case "mnuStatistiekTab"
                 StatistiekTab.IsSelected = True
             Case "mnuJsonTab"

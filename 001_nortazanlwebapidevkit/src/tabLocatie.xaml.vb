@@ -21,7 +21,7 @@ Public Class tabLocatie
             ' Mask priority is: the value set on this property, then the Map setting, then the
             ' built-in map address. The mask needs {lat} and {long}.
             If String.IsNullOrEmpty(_selectedUrlMask) AndAlso String.IsNullOrEmpty(My.Settings.Map) Then
-                _selectedUrlMask = "https://www.google.com/maps/@?api=1&map_action=map&zoom=19&center={lat}%2C{long}"
+                _selectedUrlMask = SharedValues.urlGM
             ElseIf String.IsNullOrEmpty(_selectedUrlMask) Then
                 _selectedUrlMask = My.Settings.Map
             End If
