@@ -11,7 +11,7 @@ Public Class ShippedFilesTests
         Do Until File.Exists(Path.Combine(folder, "nortaza.slnx"))
             folder = Path.GetDirectoryName(folder.TrimEnd(Path.DirectorySeparatorChar))
         Loop
-        Return Path.Combine(folder, "001_nortazanlwebapidevkit", "src")
+        Return Path.Combine(folder, "nortazanlwebapidevkit", "src")
     End Function
 
     <Fact>
